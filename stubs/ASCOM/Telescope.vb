@@ -25,6 +25,7 @@ Public Class Telescope
 
     Public Sub New(TelescopeID As String)
         If TelescopeID <> SimulatorID Then Throw New ArgumentException("Il driver del telescopio " & TelescopeID & " non è registrato")
+        RA = SiderealTime
         Dec = 90
         StopTime = SiderealTime
     End Sub

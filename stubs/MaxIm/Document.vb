@@ -22,9 +22,9 @@ Public Class Document
     Public Property ImageScale As Double Implements IDocument.ImageScale
 
     ''' <summary>
-    ''' A BMP without its 14-byte file header: a 40-byte BITMAPINFOHEADER, then 24-bit grey rows
-    ''' from the bottom up, each padded to 4 bytes, stretched from the darkest to the brightest
-    ''' pixel.
+    ''' A BMP without its 14-byte file header: a 40-byte BITMAPINFOHEADER, then grey rows from the
+    ''' bottom up, stretched from the darkest to the brightest pixel. The pixels take 32 bits, not
+    ''' 24: Mono's PictureBox paints no 24-bit image.
     ''' </summary>
     Public Property StretchedBMP As Object Implements IDocument.StretchedBMP
         Get
@@ -33,23 +33,21 @@ Public Class Document
                 Low = Math.Min(Low, Value)
                 High = Math.Max(High, Value)
             Next
-            Dim RowSize As Integer = (XSize * 3 + 3) \ 4 * 4
             Dim Stream As New IO.MemoryStream()
             Dim Writer As New IO.BinaryWriter(Stream)
             Writer.Write(40)
             Writer.Write(CInt(XSize))
             Writer.Write(CInt(YSize))
             Writer.Write(CShort(1))
-            Writer.Write(CShort(24))
+            Writer.Write(CShort(32))
             Writer.Write(0)
-            Writer.Write(RowSize * YSize)
+            Writer.Write(CInt(XSize) * YSize * 4)
             Writer.Write(New Byte(15) {})
             For Y As Integer = YSize - 1 To 0 Step -1
                 For X As Integer = 0 To XSize - 1
                     Dim Grey As Byte = CByte(If(High > Low, (Pixels(X, Y) - Low) / (High - Low) * 255, 0))
-                    Writer.Write(New Byte() {Grey, Grey, Grey})
+                    Writer.Write(New Byte() {Grey, Grey, Grey, 0})
                 Next
-                Writer.Write(New Byte(RowSize - XSize * 3 - 1) {})
             Next
             Return Stream.ToArray()
         End Get
