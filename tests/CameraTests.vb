@@ -49,8 +49,8 @@ Public Class CameraTests
     ''' </summary>
     <Fact>
     Public Sub TakingAnImageShowsTheCentredCropAndTheSelectableArea()
-        Environment.SetEnvironmentVariable("MAXIM_SIM_DRIFT_RATE", "0")
         Dim F As ObvaNor.FormMain = Connected()
+        Environment.SetEnvironmentVariable("MAXIM_SIM_DRIFT_RATE", "0")
         For Each Crop As Integer In {480, 600}
             F.NumericCrop.Value = Crop
             F.ButtonTake.PerformClick()
