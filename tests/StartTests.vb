@@ -9,6 +9,7 @@ Public Class StartTests
         F.Left = 40
         F.Top = 30
         F.NumericExpTime.Value = 2.5D
+        F.NumericCrop.Value = 600
         F.RadioButtonW.Checked = True
         F.Close()
         SaveSetting("ObvaNor", "Last Data", "Position Angle", "77.5")
@@ -17,6 +18,7 @@ Public Class StartTests
         F = Show()
         Assert.Equal(New Point(40, 30), F.Location)
         Assert.Equal(2.5D, F.NumericExpTime.Value)
+        Assert.Equal(600D, F.NumericCrop.Value)
         Assert.True(F.RadioButtonW.Checked)
         Assert.Equal("Angolo di rotazione: 77.50°", F.LabelPlateAngle.Text)
         Assert.Equal("Scala: 1.25 arcsec/px", F.LabelPlateScale.Text)

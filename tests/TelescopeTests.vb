@@ -2,10 +2,7 @@ Public Class TelescopeTests
 
     <Fact>
     Public Sub SelectingSavesTheIdAndEnablesConnectUnlessCancelled()
-        Dim F As ObvaNor.FormMain = Open()
-        SaveSetting("ObvaNor", "ASCOM", "Telescope ID", "")
-        F.Close()
-        F = Show()
+        Dim F As ObvaNor.FormMain = Open("")
         Assert.False(F.ButtonConnect.Enabled)
         Answer("OK")
         F.ButtonTelescopeSelect.PerformClick()
@@ -37,10 +34,7 @@ Public Class TelescopeTests
 
     <Fact>
     Public Sub AnUnknownTelescopeShowsTheErrorAndLeavesAllDisabled()
-        Dim F As ObvaNor.FormMain = Open()
-        SaveSetting("ObvaNor", "ASCOM", "Telescope ID", "ASCOM.Nessuno.Telescope")
-        F.Close()
-        F = Show()
+        Dim F As ObvaNor.FormMain = Open("ASCOM.Nessuno.Telescope")
         Answer("OK")
         F.ButtonConnect.PerformClick()
         Assert.Contains("ASCOM.Nessuno.Telescope", Said)

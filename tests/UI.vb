@@ -10,15 +10,15 @@ Public Module UI
     Public Said As String
 
     ''' <summary>
-    ''' A new main window with no saved settings but the simulator's ID, the sky set back to its
+    ''' A new main window with no saved settings but the telescope ID, the sky set back to its
     ''' defaults.
     ''' </summary>
-    Public Function Open() As ObvaNor.FormMain
+    Public Function Open(Optional TelescopeID As String = Simulator) As ObvaNor.FormMain
         Try
             DeleteSetting("ObvaNor")
         Catch ex As ArgumentException
         End Try
-        SaveSetting("ObvaNor", "ASCOM", "Telescope ID", Simulator)
+        SaveSetting("ObvaNor", "ASCOM", "Telescope ID", TelescopeID)
         For Each Name As String In {"MAXIM_SIM_DRIFT_RATE", "MAXIM_SIM_POSITION_ANGLE", "MAXIM_SIM_IMAGE_SCALE", "MAXIM_SIM_MIRRORED"}
             Environment.SetEnvironmentVariable(Name, Nothing)
         Next
