@@ -82,6 +82,19 @@ Public Class CameraTests
         Assert.True(F.ButtonTakeLoop.Enabled And F.NumericExpTime.Enabled And F.PictureBoxCamera.Enabled)
         Assert.False(F.ButtonCancel.Enabled)
         F.Close()
+
+        ' Closing the window ends the loop; after 10 s the test stops it itself.
+        F = Connected()
+        Dim Ended As Boolean, Watch As Stopwatch = Stopwatch.StartNew()
+        [When](Function() F.PictureBoxCamera.Image IsNot Nothing, Sub() F.Close())
+        [When](Function() F.ButtonTake.Enabled Or Watch.Elapsed.TotalSeconds > 10,
+               Sub()
+                   Ended = F.ButtonTake.Enabled
+                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.ButtonCancel, {EventArgs.Empty})
+               End Sub)
+        F.ButtonTakeLoop.PerformClick()
+        WaitUntil(Function() Done() And F.ButtonTake.Enabled)
+        Assert.True(Ended)
     End Sub
 
     ''' <summary>

@@ -67,6 +67,13 @@ Public Class DriftTests
         Assert.Equal(New Size(480, 480), F.PictureBoxCamera.Image.Size)
         Assert.False(F.ButtonReset.Enabled)
         Assert.True(F.ButtonDrift.Enabled)
+
+        ' Stop during the first exposure: nothing is measured, the crop comes back.
+        F.NumericExpTime.Value = 2
+        [When](Function() F.ButtonReset.Enabled, Sub() F.ButtonCancel.PerformClick())
+        Click(F, Star(F))
+        WaitUntil(Function() F.ButtonTake.Enabled)
+        Assert.Equal(New Size(480, 480), F.PictureBoxCamera.Image.Size)
         F.Close()
     End Sub
 

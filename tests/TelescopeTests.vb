@@ -18,7 +18,10 @@ Public Class TelescopeTests
 
     <Fact>
     Public Sub ConnectLinksBothAndDisconnectReleasesThem()
-        Dim F As ObvaNor.FormMain = Connected()
+        Dim F As ObvaNor.FormMain = Open()
+        ' The camera is already linked in MaxIm DL: Connect still connects.
+        CType(GetType(ObvaNor.FormMain).GetField("MaxImCam", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F), MaxIm.CCDCamera).LinkEnabled = True
+        F.ButtonConnect.PerformClick()
         Assert.True(F.GroupBoxTelescope.Enabled And F.GroupBoxCamera.Enabled And F.GroupBoxPlateSolving.Enabled And F.GroupBoxAnalysis.Enabled)
         Assert.Equal({"Luminanza", "Rosso", "Verde", "Blu"}, F.ComboBoxFilter.Items.Cast(Of String)())
         Assert.Equal(1200D, F.NumericCrop.Maximum)

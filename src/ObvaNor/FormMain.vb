@@ -96,6 +96,11 @@ Public Class FormMain
     Private Sub FormMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         TimerStatus.Enabled = False                                                     'disabilita l'utility del monitor
+        AbortImaging = True                                                             'interrompe l'acquisizione in corso
+        If TelescopeConnected And ButtonCancel.Enabled = False Then                     'disconnette il telescopio e la camera
+            AscomTelescope.Dispose()
+            MaxImCam.LinkEnabled = False
+        End If
 
         ' This is a single-line If, so only the restore is conditional and the saves below always
         ' run. A minimized window is restored so it is not saved as minimized. It is then forced
@@ -315,7 +320,7 @@ Public Class FormMain
 
         ' Disconnect does nothing while an acquisition runs, which is whenever ButtonCancel is
         ' enabled.
-        If MaxImCam.LinkEnabled Then                                                                        'verifica se la camera è già connessa
+        If TelescopeConnected Then                                                                          'verifica se la camera e il telescopio sono già connessi
             If ButtonCancel.Enabled = False Then
                 AscomTelescope.Tracking = False                                                                 'disattiva il tracking
                 MaxImCam.LinkEnabled = False
@@ -343,7 +348,7 @@ Public Class FormMain
                 AscomTransform.SiteLongitude = AscomTelescope.SiteLongitude
                 AscomTransform.SiteElevation = AscomTelescope.SiteElevation
                 AscomTransform.SiteTemperature = 0
-                AscomTelescope.Unpark()                                                                             'non può attivare il tracking se il telescopio è parcheggiato
+                If AscomTelescope.AtPark Then AscomTelescope.Unpark()                                               'non può attivare il tracking se il telescopio è parcheggiato
                 AscomTelescope.Tracking = True                                                                      'starta il tracking
                 TelescopeConnected = True
                 ' This records the current side as the baseline. Otherwise the first status tick
@@ -419,7 +424,11 @@ Public Class FormMain
             Catch ex As Exception
                 MaxImCam.LinkEnabled = False
                 MaxImApp.TelescopeConnected = False
-                If AscomTelescope IsNot Nothing Then AscomTelescope.Connected = False
+                If AscomTelescope IsNot Nothing Then
+                    AscomTelescope.Connected = False
+                    AscomTelescope.Dispose()                                                                    'rilascia il driver del telescopio
+                    AscomTelescope = Nothing
+                End If
                 GroupBoxTelescope.Enabled = False
                 GroupBoxCamera.Enabled = False
                 GroupBoxPlateSolving.Enabled = False
@@ -621,12 +630,15 @@ Public Class FormMain
             Dim MyFont As New Font("Arial", 32, FontStyle.Bold)                          'disegna il numero di correzioni
             Dim MyBrush As New SolidBrush(Color.Magenta)
             CameraGraph.DrawString(CorrectionRepeat.ToString & "x", MyFont, MyBrush, 10, 10)
+            MyFont.Dispose()
+            MyBrush.Dispose()
         Else
             ' Outside drift mode, the red frame marks where a click is accepted, with a 127 px
             ' margin on each side as in PictureBoxCamera_MouseUp.
             CameraGraph.DrawRectangle(Pens.Red, 127, 127, MaxImCam.NumX - 255, MaxImCam.NumY - 255)
         End If
 
+        CameraGraph.Dispose()
         PictureBoxCamera.Image = CameraBitmap                                            'mostra il bitmap modificato
 
     End Sub
@@ -682,6 +694,7 @@ Public Class FormMain
 
             Do Until AbortImaging                                                        'mantiene l'analisi finché non viene annullata
                 Call TakeImage(Convert.ToDouble(NumericExpTime.Value), Convert.ToInt16(NumericBinning.Value))   'acquisisce un'immagine
+                If AbortImaging Then Exit Do                                             'esposizione annullata: nessuna immagine da misurare
                 Dim Settings(2) As Integer
                 Settings(0) = 40                                                         'sogliatura
                 Settings(1) = 5                                                          'raggio interno
@@ -758,6 +771,7 @@ Public Class FormMain
                     CameraGraph.DrawLine(Pens.Red, StarPoint.X + CorrectionRatio, StarPoint.Y + 40, StarPoint.X + CorrectionRatio, StarPoint.Y + 10)
                 Next
 
+                CameraGraph.Dispose()
                 PictureBoxCamera.Image = CameraBitmap                                                       'mostra il bitmap modificato
                 PictureBoxCamera.Refresh()
                 My.Application.DoEvents()                                                                   'permette la ricezione dell'evento click del pulsante
@@ -824,6 +838,7 @@ Public Class FormMain
         Header.CopyTo(StreamBMP, 0)
         Stream.CopyTo(StreamBMP, 14)
         Dim ImageConvert As New ImageConverter()
+        If CameraBitmap IsNot Nothing Then CameraBitmap.Dispose()                                      'rilascia l'immagine precedente
         CameraBitmap = ImageConvert.ConvertFrom(StreamBMP)
 
         PictureBoxCamera.Image = CameraBitmap                                                           'visualizza l'immagine convertita
