@@ -546,8 +546,8 @@ Public Class FormMain
             ' the crop offset (same formula as StartX in ButtonTake_Click) gives full-frame binned
             ' coordinates. Example: 1600 px wide, bin 1, crop 480, click at 200 → 200 + 560 = 760.
             ' StarCenter is a Point, so half pixels are rounded.
-            StarCenter.X = e.Location.X + ((CDbl(MaxImCam.CameraXSize) / CDbl(MaxImCam.BinX)) - Convert.ToDouble(NumericCrop.Value)) / 2             'calcola il centro della stella
-            StarCenter.Y = e.Location.Y + ((CDbl(MaxImCam.CameraYSize) / CDbl(MaxImCam.BinY)) - Convert.ToDouble(NumericCrop.Value)) / 2
+            StarCenter.X = e.Location.X + ((MaxImCam.CameraXSize / MaxImCam.BinX) - Convert.ToDouble(NumericCrop.Value)) / 2             'calcola il centro della stella
+            StarCenter.Y = e.Location.Y + ((MaxImCam.CameraYSize / MaxImCam.BinY) - Convert.ToDouble(NumericCrop.Value)) / 2
 
             AbortImaging = False
             Cursor = Cursors.WaitCursor
@@ -671,7 +671,7 @@ Public Class FormMain
 
     Private Sub TimerStar_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerStar.Tick
         Dim Statistics As Object, StarPoint As Point
-        Dim CorrectionRatio As Short
+        Dim LineOffset As Short
 
         ' This timer is one-shot, like TimerLoop.
         TimerStar.Enabled = False
@@ -764,11 +764,11 @@ Public Class FormMain
                 CameraGraph = Graphics.FromImage(CameraBitmap)                                              'disegna l'immagine
                 ' Three parallel lines per arm (offsets −1, 0, +1) give a 3 px thick crosshair.
                 ' Each arm runs from 10 to 40 px off the centre, leaving the star uncovered.
-                For CorrectionRatio = -1 To 1
-                    CameraGraph.DrawLine(Pens.Red, StarPoint.X - 40, StarPoint.Y + CorrectionRatio, StarPoint.X - 10, StarPoint.Y + CorrectionRatio)
-                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + CorrectionRatio, StarPoint.Y - 40, StarPoint.X + CorrectionRatio, StarPoint.Y - 10)
-                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + 40, StarPoint.Y + CorrectionRatio, StarPoint.X + 10, StarPoint.Y + CorrectionRatio)
-                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + CorrectionRatio, StarPoint.Y + 40, StarPoint.X + CorrectionRatio, StarPoint.Y + 10)
+                For LineOffset = -1 To 1
+                    CameraGraph.DrawLine(Pens.Red, StarPoint.X - 40, StarPoint.Y + LineOffset, StarPoint.X - 10, StarPoint.Y + LineOffset)
+                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + LineOffset, StarPoint.Y - 40, StarPoint.X + LineOffset, StarPoint.Y - 10)
+                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + 40, StarPoint.Y + LineOffset, StarPoint.X + 10, StarPoint.Y + LineOffset)
+                    CameraGraph.DrawLine(Pens.Red, StarPoint.X + LineOffset, StarPoint.Y + 40, StarPoint.X + LineOffset, StarPoint.Y + 10)
                 Next
 
                 CameraGraph.Dispose()
